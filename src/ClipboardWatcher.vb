@@ -16,7 +16,7 @@ Public Class ClipboardWatcher
     Public Event Changed As EventHandler
 
     Private Sub New()
-        CreateHandle(New CreateParams())
+        CreateHandle(New CreateParams() With {.Caption = ""})
         ' Keeps the previous viewer so Dispose can give the slot back.
         _hview = SetClipboardViewer(Handle)
     End Sub
@@ -41,7 +41,9 @@ Public Class ClipboardWatcher
 
             End If
 
-            DestroyHandle()
+            ' Mono's X11 driver can destroy only a control's window; the watcher's hidden window
+            ' is released and goes with the program.
+            ReleaseHandle()
             Dim hwtmp As IntPtr = SetClipboardViewer(_hview)
         End If
 

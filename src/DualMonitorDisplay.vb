@@ -309,7 +309,7 @@ Public Class DualMonitorDisplay
             Dim myEncoderParameter As EncoderParameter =
               New EncoderParameter(QualityEncoder, qual)
             myEncoderParameters.Param(0) = myEncoderParameter
-            bm.Save(System.IO.Path.GetDirectoryName(Application.ExecutablePath) & "\" & FTPFile & "." & Type, jpgEncoder, myEncoderParameters)
+            bm.Save(System.IO.Path.GetDirectoryName(Application.ExecutablePath) & System.IO.Path.DirectorySeparatorChar & FTPFile & "." & Type, jpgEncoder, myEncoderParameters)
         End If
 
         ' The upload reads FTPFile.Type relative to the working directory, so that directory is
