@@ -24,18 +24,18 @@ Public Class frmSettings
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        Programm_Mode = txtProgrammMode.Text
-        UseFTP_Type = txtUseFTP.Text
+        Programm_Mode = Val(txtProgrammMode.Text)
+        UseFTP_Type = Val(txtUseFTP.Text)
         FTPServer = txtFTPServer.Text
         FTPFile = txtFTPFile.Text
         FTPUser = txtFTPUser.Text
         FTPPassword = txtFTPPassword.Text
-        FTPPort = txtFTPPort.Text
+        FTPPort = Val(txtFTPPort.Text)
         FTPCloudID = txtFTPCloudID.Text
         FTPCloudPassword = txtFTPCloudPassword.Text
-        FTPInterval = txtInterval.Text
-        Draw_Pensize = txtPenSize.Text
-        Draw_SelectedColor = txtPenColor.Text
+        FTPInterval = Val(txtInterval.Text)
+        Draw_Pensize = Val(txtPenSize.Text)
+        Draw_SelectedColor = Val(txtPenColor.Text)
 
         INI_Write_String("Main", "ProgrammMode", Programm_Mode)
         INI_Write_String("FTP", "UseFTP", UseFTP_Type)
