@@ -10,8 +10,8 @@ Namespace INI
         End Function
 
         ''' <summary>
-        ''' Returns the index of the key's line, or -1. Section receives the index of the section's
-        ''' line, or -1, and Last the index after the section's last line.
+        ''' Returns the index of the key's line in the section, or -1. Last receives the index after
+        ''' the section's last non-blank line, or -1 when there is no such section.
         ''' </summary>
         Private Function INI_Find(Lines As List(Of String), Section As String, Key As String, ByRef Last As Integer) As Integer
             Dim InSection As Boolean = False
@@ -60,13 +60,14 @@ Namespace INI
             Dim Lines As List(Of String) = INI_Lines()
             Dim Last As Integer
             Dim i As Integer = INI_Find(Lines, Section, Key, Last)
+            Dim Entry As String = Key & "=" & Value
             If i >= 0 Then
-                Lines(i) = Key & "=" & Value
+                Lines(i) = Entry
             ElseIf Last >= 0 Then
-                Lines.Insert(Last, Key & "=" & Value)
+                Lines.Insert(Last, Entry)
             Else
                 Lines.Add("[" & Section & "]")
-                Lines.Add(Key & "=" & Value)
+                Lines.Add(Entry)
             End If
             System.IO.File.WriteAllLines(INI_File, Lines)
         End Sub
