@@ -44,8 +44,11 @@ Public Class DualMonitorDisplay
         ' The timer ticks in every mode but only reloads the image in viewer mode 1.
         If Programm_Mode = 1 Then
             Try
-                ' No separator is inserted, so FTPServer must end with one.
+                ' No separator is inserted, so FTPServer must end with one. The picture shown
+                ' before is disposed once the new one has loaded.
+                Dim Vorher As Image = Anzeige.Image
                 Anzeige.Image = System.Drawing.Bitmap.FromFile(FTPServer & FTPFile & ".jpg")
+                If Vorher IsNot Nothing Then Vorher.Dispose()
                 Anzeige.Refresh()
             Catch ex As Exception
                 lblVersion.Text = "Error: " & ex.Message & vbNewLine & FTPServer & FTPFile
@@ -286,7 +289,11 @@ Public Class DualMonitorDisplay
                     Dim myBitmap2 As Bitmap = New Bitmap(CInt(myBitmap.Width * scale), CInt(myBitmap.Height * scale))
                     Dim myGraph As Graphics = Graphics.FromImage(myBitmap2)
                     myGraph.DrawImage(myBitmap, 0, 0, myBitmap2.Width + 1, myBitmap2.Height + 1)
+                    myGraph.Dispose()
+                    myBitmap.Dispose()
+                    Dim Vorher As Image = Anzeige.Image
                     Anzeige.Image = myBitmap2
+                    Vorher.Dispose()
                 End If
 
             End If
@@ -310,6 +317,8 @@ Public Class DualMonitorDisplay
               New EncoderParameter(QualityEncoder, qual)
             myEncoderParameters.Param(0) = myEncoderParameter
             bm.Save(System.IO.Path.GetDirectoryName(Application.ExecutablePath) & System.IO.Path.DirectorySeparatorChar & FTPFile & "." & Type, jpgEncoder, myEncoderParameters)
+            bm.Dispose()
+            myEncoderParameters.Dispose()
         End If
 
         ' The upload reads FTPFile.Type relative to the working directory, so that directory is
@@ -334,6 +343,7 @@ Public Class DualMonitorDisplay
                 End If
             Catch ex As Exception
                 lblVersion.Text = "Error: " & ex.Message
+                Exit Sub
             End Try
         End If
 
@@ -351,7 +361,7 @@ Public Class DualMonitorDisplay
             MsgBox("SAVE Not implemented", vbOKOnly + vbInformation, "Renrotor")
         End If
 
-        ' The status label is hidden at the end of every call.
+        ' The status label is hidden at the end of every call that met no error.
         lblVersion.Visible = False
     End Sub
 
@@ -375,6 +385,7 @@ Public Class DualMonitorDisplay
                 End If
             Catch ex As Exception
                 lblVersion.Text = "Error: " & ex.Message
+                Exit Sub
             End Try
         End If
 
@@ -443,7 +454,7 @@ Public Class DualMonitorDisplay
                     Upload_File("jpg")
                 End If
 
-                Call INI_Write_String("Import", "DefaultPath", .FileName)
+                Call INI_Write_String("Import", "DefaultPath", System.IO.Path.GetDirectoryName(.FileName))
 
             End If
 

@@ -51,10 +51,12 @@ Module bas_SEVFTP
             rtn = FTPChangeDir(hSocket, "/httpdocs/cloud/" & FTPCloudID.Trim)
         End If
 
-        ' A failed directory change is only reported, and the transfer still runs in the session's
-        ' current directory.
+        ' A failed directory change is reported and ends the session, so nothing is written
+        ' outside the cloud folder.
         If rtn = 0 Then
             MsgBox("Error during FTP-ChangeDir", MsgBoxStyle.Critical, "Renrotor")
+            FTPQuit(hSocket)
+            Return (False)
         End If
         lx = 2
         rtn = FTPFileUpload(hSocket, 0, FTPServer, FTP_TempFile, FTP_Datei, lx)
@@ -106,6 +108,8 @@ Module bas_SEVFTP
 
         If rtn = 0 Then
             MsgBox("Error during FTP-ChangeDir", MsgBoxStyle.Critical, "Renrotor")
+            FTPQuit(hSocket)
+            Return (False)
         End If
         lx = 2
         rtn = FTPFileDownload(hSocket, 0, FTPServer, FTP_Datei, FTP_Datei, lx)

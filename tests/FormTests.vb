@@ -93,7 +93,7 @@ Public Class FormTests
             Form.local_Picture_btn.PerformClick()
             Assert.Equal(New Size(60, 50), Form.Anzeige.Image.Size)
             Assert.True(File.Exists(Path.Combine(Folder, "local.jpg")))
-            Assert.Equal(Chosen, INI_Read_String("Import", "DefaultPath", ""))
+            Assert.Equal(Path.GetDirectoryName(Chosen), INI_Read_String("Import", "DefaultPath", ""))
         End Using
     End Sub
 
@@ -107,6 +107,9 @@ Public Class FormTests
         Using Form = Start("[Main]", "ProgrammMode=1", "[FTP]", "FTPServer=" & Shared_, "FTPFile=screen")
             Raise(Form.Timer, "OnTick", EventArgs.Empty)
             Assert.Equal(New Size(40, 30), Form.Anzeige.Image.Size)
+            Dim Shown As Image = Form.Anzeige.Image
+            Raise(Form.Timer, "OnTick", EventArgs.Empty)
+            Assert.Throws(Of ArgumentException)(Function() Shown.Width)
             FTPFile = "missing"
             Raise(Form.Timer, "OnTick", EventArgs.Empty)
             Assert.StartsWith("Error: ", Form.lblVersion.Text)

@@ -94,12 +94,29 @@ Public Class FtpTests
     End Sub
 
     <Fact>
-    Public Sub UploadWithNoServerShowsTheError()
+    Public Sub DllTransfersStopWhenTheCloudFolderIsMissing()
+        File.WriteAllLines(Path.Combine(Ftp.Root, "filelist_dualmonitor.txt"), {"Other.mp4"})
+        File.WriteAllText(Path.Combine(Ftp.Root, "dualmonitor.jpg"), "unrelated")
+        File.Delete(Path.Combine(Folder, "filelist_dualmonitor.txt"))
+        Answer(Sub(Box) Box.DialogResult = DialogResult.OK)
+        Using Form = Start(Settings(2, "missing"))
+            Assert.Empty(Form.Video_Auswahl.Items)
+            Answer(Sub(Box) Box.DialogResult = DialogResult.OK)
+            Raise(Form.Anzeige, "OnMouseUp", Mouse(MouseButtons.Left, 1, 1))
+        End Using
+        Assert.Equal("unrelated", File.ReadAllText(Path.Combine(Ftp.Root, "dualmonitor.jpg")))
+    End Sub
+
+    <Fact>
+    Public Sub TransfersWithNoServerShowTheError()
         Dim Lines As String() = Settings(1, "0")
         Lines(2) = "FTPServer=ftp://127.0.0.1:1"
         Using Form = Start(Lines)
+            Assert.StartsWith("Error: ", Form.lblVersion.Text)
+            Assert.True(Form.lblVersion.Visible)
             Raise(Form.Anzeige, "OnMouseUp", Mouse(MouseButtons.Left, 1, 1))
             Assert.StartsWith("Error: ", Form.lblVersion.Text)
+            Assert.True(Form.lblVersion.Visible)
         End Using
     End Sub
 
