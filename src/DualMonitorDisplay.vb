@@ -16,7 +16,7 @@ Public Class DualMonitorDisplay
     ''' <summary>
     ''' Releases the shared watcher together with the form.
     ''' </summary>
-    Private Sub frmClipboardWatch_Disposed(sender As Object, e As System.EventArgs) Handles Me.Disposed
+    Private Sub DualMonitorDisplay_Disposed(sender As Object, e As System.EventArgs) Handles Me.Disposed
         _Watcher.Dispose()
     End Sub
 
@@ -461,7 +461,7 @@ Public Class DualMonitorDisplay
         End With
     End Sub
 
-    Private Sub Video_Auswahl_SelectedIndexChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Video_Auswahl.SelectedIndexChanged
+    Private Sub Video_Auswahl_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Video_Auswahl.SelectedIndexChanged
 
         Dim Buffer As String = Video_Auswahl.Text
 
