@@ -216,17 +216,17 @@ Public Class DualMonitorDisplay
             End Select
 
             '"Scale Image"
-            Dim pictureRatio, boxRatio As Single
+            Dim widthRatio, heightRatio As Single
             Dim Scale As Single
             ' Both ratios give control pixels per image pixel. The smaller one is the factor Zoom
             ' mode uses to fit the whole image.
-            pictureRatio = (1 / Anzeige.Image.Width) * Anzeige.Width
-            boxRatio = (1 / Anzeige.Image.Height) * Anzeige.Height
+            widthRatio = (1 / Anzeige.Image.Width) * Anzeige.Width
+            heightRatio = (1 / Anzeige.Image.Height) * Anzeige.Height
 
-            If pictureRatio < boxRatio Then
-                Scale = pictureRatio
+            If widthRatio < heightRatio Then
+                Scale = widthRatio
             Else
-                Scale = boxRatio
+                Scale = heightRatio
             End If
 
             '"Compute the size of the picture borders for center the picture "
@@ -241,9 +241,9 @@ Public Class DualMonitorDisplay
             ' Draws straight into the displayed image. DirectCast throws if Anzeige.Image is not a
             ' Bitmap.
             bmp = DirectCast(Anzeige.Image, Bitmap)
-            Dim flagGraphic As Graphics = Graphics.FromImage(bmp)
-            flagGraphic.FillEllipse(myBrush, e.X / Scale + LeftOS, e.Y / Scale + TopOS, Draw_Pensize, Draw_Pensize)
-            flagGraphic.Dispose()
+            Dim myGraph As Graphics = Graphics.FromImage(bmp)
+            myGraph.FillEllipse(myBrush, e.X / Scale + LeftOS, e.Y / Scale + TopOS, Draw_Pensize, Draw_Pensize)
+            myGraph.Dispose()
             ' Reassigning the image makes the PictureBox repaint with the new dot.
             Anzeige.Image = bmp
 
@@ -268,18 +268,18 @@ Public Class DualMonitorDisplay
             ' Both limits must be positive. The default of 0 turns resizing off.
             If MaxWidth > 0 And MaxHeight > 0 Then
 
-                Dim pictureRatio, boxRatio As Decimal
+                Dim widthRatio, heightRatio As Decimal
                 Dim scale As Decimal
 
                 ' The smaller ratio keeps both sides within the limits. For example, 2000x1000
                 ' with limits 800x600 gives 0.4 and results in 800x400.
-                pictureRatio = (1 / Anzeige.Image.Width) * MaxWidth
-                boxRatio = (1 / Anzeige.Image.Height) * MaxHeight
+                widthRatio = (1 / Anzeige.Image.Width) * MaxWidth
+                heightRatio = (1 / Anzeige.Image.Height) * MaxHeight
 
-                If pictureRatio > boxRatio Then
-                    scale = boxRatio
+                If widthRatio > heightRatio Then
+                    scale = heightRatio
                 Else
-                    scale = pictureRatio
+                    scale = widthRatio
                 End If
 
                 ' Only shrinks, never enlarges. The reduced bitmap replaces the displayed image,
