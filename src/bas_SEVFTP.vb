@@ -16,7 +16,7 @@ Module bas_SEVFTP
     Public Declare Function FTPRemoveDir Lib "sevFTP10.dll" (ByVal hSocket As Short, ByVal sRemoteDir As String) As Short
     Public Declare Function FTPFileList Lib "sevFTP10.dll" (ByVal hSocket As Short, ByVal sServer As String, ByRef sFiles() As String) As Short
     Public Declare Function FTPFileListEx Lib "sevFTP10.dll" (ByVal hSocket As Short, ByVal sServer As String, ByRef sFiles() As String) As Short
-    'Declare nTransferMode Short to upload or donwload Text or Binary
+    'Declare nTransferMode Short to upload or download Text or Binary
     Public Declare Function FTPFileUpload Lib "sevFTP10.dll" (ByVal hSocket As Short, ByVal hStatus As Short, ByVal sServer As String, ByVal sRemoteFile As String, ByVal sLocalFile As String, ByVal nTransferMode As Short) As Short
     Public Declare Function FTPFileDownload Lib "sevFTP10.dll" (ByVal hSocket As Short, ByVal hStatus As Short, ByVal sServer As String, ByVal sRemoteFile As String, ByVal sLocalFile As String, ByVal nTransferMode As Short) As Short
     Public Declare Function FTPFileRead Lib "sevFTP10.dll" (ByVal hSocket As Short, ByVal hStatus As Short, ByVal sServer As String, ByVal sRemoteFile As String, ByVal nTransferMode As Short) As String
@@ -31,7 +31,7 @@ Module bas_SEVFTP
     ''' </summary>
     Public Function Upload_FTP(ByVal FTP_Datei As String, FTP_Server As String, FTP_User As String, FTP_Password As String, FTP_Port As Integer) As Boolean
         Dim hSocket As Short
-        Dim rtn As Long, lx As Long, FTP_TempFile As String
+        Dim rtn As Long, nTransferMode As Long, FTP_TempFile As String
 
         FTP_TempFile = "TEMP_" & FTP_Datei
 
@@ -58,8 +58,8 @@ Module bas_SEVFTP
             FTPQuit(hSocket)
             Return (False)
         End If
-        lx = 2
-        rtn = FTPFileUpload(hSocket, 0, FTPServer, FTP_TempFile, FTP_Datei, lx)
+        nTransferMode = 2
+        rtn = FTPFileUpload(hSocket, 0, FTPServer, FTP_TempFile, FTP_Datei, nTransferMode)
 
         If (rtn = 0) Then
             MsgBox("Fehler beim Upload." & vbCrLf & FTPStatusCode() & ", " & FTPStatusMsg())
@@ -69,9 +69,7 @@ Module bas_SEVFTP
 
         ' The delete result is ignored, so a first upload with no existing remote file still
         ' reaches the rename.
-        rtn = FTPFileDelete(hSocket, FTP_Datei)
-        If rtn = 0 Then
-        End If
+        FTPFileDelete(hSocket, FTP_Datei)
         ' If the rename fails, the new content stays on the server under the TEMP_ name.
         rtn = FTPFileRename(hSocket, FTP_TempFile, FTP_Datei)
         If rtn = 0 Then
@@ -89,9 +87,7 @@ Module bas_SEVFTP
     ''' </summary>
     Public Function Download_FTP(ByVal FTP_Datei As String, FTP_Server As String, FTP_User As String, FTP_Password As String, FTP_Port As Integer) As Boolean
         Dim hSocket As Short
-        Dim rtn As Long, lx As Long, FTP_TempFile As String
-
-        FTP_TempFile = "TEMP_" & FTP_Datei
+        Dim rtn As Long, nTransferMode As Long
 
         hSocket = FTPConnect(FTP_Server, FTP_User, FTP_Password, FTP_Port)
 
@@ -111,8 +107,8 @@ Module bas_SEVFTP
             FTPQuit(hSocket)
             Return (False)
         End If
-        lx = 2
-        rtn = FTPFileDownload(hSocket, 0, FTPServer, FTP_Datei, FTP_Datei, lx)
+        nTransferMode = 2
+        rtn = FTPFileDownload(hSocket, 0, FTPServer, FTP_Datei, FTP_Datei, nTransferMode)
         If (rtn = 0) Then
             MsgBox("Fehler beim Download." & vbCrLf & FTPStatusCode() & ", " & FTPStatusMsg())
             FTPQuit(hSocket)
