@@ -351,7 +351,7 @@ Public Class DualMonitorDisplay
             lblVersion.Text = "Upload dll"
             lblVersion.Visible = True
             lblVersion.Refresh()
-            Dim result As Boolean = bas_SEVFTP.Upload_FTP(FTPFile & "." & Type, FTPServer, FTPUser, FTPPassword, FTPPort)
+            bas_SEVFTP.Upload_FTP(FTPFile & "." & Type, FTPServer, FTPUser, FTPPassword, FTPPort)
         End If
 
         If UseFTP_Type = 3 Then
@@ -393,14 +393,12 @@ Public Class DualMonitorDisplay
             lblVersion.Text = "Download dll"
             lblVersion.Visible = True
             lblVersion.Refresh()
-            Dim result As Boolean = bas_SEVFTP.Download_FTP("filelist_" & FTPFile & ".txt", FTPServer, FTPUser, FTPPassword, FTPPort)
+            bas_SEVFTP.Download_FTP("filelist_" & FTPFile & ".txt", FTPServer, FTPUser, FTPPassword, FTPPort)
         End If
         lblVersion.Visible = False
     End Sub
 
     Private Sub Video_Picture_List_Laden()
-        Dim Buffer As String
-
         ' The list group appears only in mode 0 with some FTP type set.
         If Programm_Mode <> 0 Or UseFTP_Type = 0 Then
             Video_grp.Visible = False
@@ -412,13 +410,12 @@ Public Class DualMonitorDisplay
             ' If the download fails, any copy of the list file already on disk is read instead.
             If System.IO.File.Exists("filelist_" & FTPFile & ".txt") Then
                 For Each line As String In System.IO.File.ReadLines("filelist_" & FTPFile & ".txt")
-                    Buffer = line
                     ' Lines ending in ".jpg", in any case, become pictures. Every other line,
                     ' including blank ones, becomes a video.
-                    If Buffer.ToLower.EndsWith(".jpg") Then
-                        Picture_Auswahl.Items.Add(Buffer)
+                    If line.ToLower.EndsWith(".jpg") Then
+                        Picture_Auswahl.Items.Add(line)
                     Else
-                        Video_Auswahl.Items.Add(Buffer)
+                        Video_Auswahl.Items.Add(line)
                     End If
                 Next
             End If
@@ -446,7 +443,6 @@ Public Class DualMonitorDisplay
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                 ' Bitmap.FromFile keeps the file open for as long as the image lives.
                 Anzeige.Image = System.Drawing.Bitmap.FromFile(.FileName)
-                Anzeige.Refresh()
                 Anzeige.Refresh()
                 Anzeige.Invalidate()
 
